@@ -57,8 +57,8 @@ Partial Public Class Form1
     Dim w88 As Integer
     Dim w99 As Integer
 
-    Dim pngray As Pen
-    Dim tensen As Pen
+    Dim pngray As Pen = New Pen(Color.Gray)
+    Dim tensen As Pen = New Pen(Color.Gray)
 
     Dim linecc() As String
 

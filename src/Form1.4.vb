@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private fnt4 As Font
+    Private fnt4 As Font = New Font("MS 明朝", 12)
 
     Friend WithEvents PrintDialog2 As System.Windows.Forms.PrintDialog
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
