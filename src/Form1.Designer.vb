@@ -444,6 +444,7 @@ Partial Class Form1
         'DataGridView1
         '
         Me.DataGridView1.Location = New System.Drawing.Point(10, 270)
+        Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.Size = New System.Drawing.Size(860, 320)
         '
         'Label51
