@@ -190,12 +190,14 @@ Namespace Global.ADODB
         Friend Row As DataRow
         Friend Name As String
 
-        ' A text longer than its column fails here.
+        ' A text longer than its column fails here, in a new row too, as in ADO.
         Public Property Value As Object
             Get
                 Return Row(Name)
             End Get
             Set(ByVal value As Object)
+                Dim size As Integer = Row.Table.Columns(Name).MaxLength
+                If size >= 0 AndAlso CStr(value).Length > size Then Throw New ArgumentException(Name & " holds at most " & size & " characters")
                 Row(Name) = value
             End Set
         End Property
