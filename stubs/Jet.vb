@@ -1,6 +1,5 @@
 ' Stand-in for Jet with ADO, ADOX and OLE DB, which exist only on Windows: the members that Form1
 ' calls, storing through SQLite with Mono's own provider Mono.Data.Sqlite.
-Imports Mono.Data.Sqlite
 
 Namespace Global.ADOX
 
@@ -28,6 +27,7 @@ Namespace Global.ADOX
             Me.connectString = connectString
         End Sub
 
+        ' The catalog's tables: Append makes one in the database.
         Public ReadOnly Property Tables As Catalog
             Get
                 Return Me

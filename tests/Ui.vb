@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' Runs Form1 as the program does, in the exe's folder, and answers its message boxes and dialogs
 ' as a user does.
 Public Module Ui

@@ -1,10 +1,6 @@
 ' Stand-in for the update-news server: serves the files beside it, index.html among them, on
 ' 127.0.0.1 (port 8080 unless given). Form1 reaches it as its proxy through http_proxy, so a request
 ' names the whole address, as in GET http://updates.example/index.html.
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
 
 Public Module NewsServer
 
