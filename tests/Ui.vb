@@ -89,7 +89,7 @@ Public Module Ui
 
     ' The page that act prints: the newest PDF in ~/PDF, at 100 pixels an inch, a pixel a page unit.
     Public Function Printed(ByVal act As Action) As Bitmap
-        Dim pdf As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim pdf As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         IO.Directory.CreateDirectory(pdf)
         Dim before As String() = IO.Directory.GetFiles(pdf)
         Answer(act)
