@@ -40,7 +40,7 @@ Namespace Global.ADOX
                 sql.Add("[" & col.Name & "] " & If(col.Type = DataTypeEnum.adInteger, "INT", "NVARCHAR(" & col.DefinedSize & ")"))
             Next
             If tbl.Keys.Count > 0 Then sql.Add("PRIMARY KEY ([" & String.Join("], [", tbl.Keys) & "])")
-            Using cnn As New SqliteConnection(ADODB.Jet.SqliteConnectString(connectString))
+            Using cnn As SqliteConnection = ADODB.Jet.Connect(connectString)
                 cnn.Open()
                 Using cmd As New SqliteCommand("CREATE TABLE [" & tbl.Name & "] (" & String.Join(", ", sql) & ")", cnn)
                     cmd.ExecuteNonQuery()
@@ -116,20 +116,21 @@ Namespace Global.ADODB
             Return CStr(jetString("Data Source")).Replace("\", "/")
         End Function
 
-        Function SqliteConnectString(ByVal connectString As String) As String
+        ' A connection, not yet open, to the SQLite file named by a Jet connection string; it fails to
+        ' open where that file is missing.
+        Function Connect(ByVal connectString As String) As SqliteConnection
             Dim sqliteString As New Data.Common.DbConnectionStringBuilder
             sqliteString("Data Source") = DataSource(connectString)
             sqliteString("FailIfMissing") = True
-            Return sqliteString.ConnectionString
+            Return New SqliteConnection(sqliteString.ConnectionString)
         End Function
     End Module
 
     Public Class Connection
         Friend Db As SqliteConnection
 
-        ' Fails on a missing file.
         Public Sub Open(ByVal connectionString As String)
-            Db = New SqliteConnection(SqliteConnectString(connectionString))
+            Db = Connect(connectionString)
             Db.Open()
         End Sub
     End Class
@@ -213,7 +214,7 @@ Namespace Global.System.Data.OleDb
         Friend Db As SqliteConnection
 
         Public Sub Open()
-            Db = New SqliteConnection(ADODB.Jet.SqliteConnectString(ConnectionString))
+            Db = ADODB.Jet.Connect(ConnectionString)
             Db.Open()
         End Sub
 
@@ -261,7 +262,7 @@ Namespace Global.System.Data.OleDb
 
         ' Opens and closes its own connection.
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
-            Using cnn As New SqliteConnection(ADODB.Jet.SqliteConnectString(SelectCommand.Connection.ConnectionString))
+            Using cnn As SqliteConnection = ADODB.Jet.Connect(SelectCommand.Connection.ConnectionString)
                 Return New SqliteDataAdapter(SelectCommand.CommandText, cnn).Fill(dataSet, srcTable)
             End Using
         End Function

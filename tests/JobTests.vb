@@ -212,10 +212,9 @@ Public Class JobTests
             Save(form, Date.Today.AddDays(-back), "100", "", "", "", "200")
         Next
         form.DateTimePicker1.Value = Date.Now.AddDays(-1)
-        Dim bars As TrackBar() = {form.TrackBar1, form.TrackBar2, form.TrackBar3, form.TrackBar4, form.TrackBar5, form.TrackBar6, form.TrackBar7, form.TrackBar8}
         Dim values As Integer() = {255, 0, 200, 0, 255, 200, 0, 200}
         For i As Integer = 0 To 7
-            bars(i).Value = values(i)
+            Bars(form)(i).Value = values(i)
         Next
         Return form
     End Function
@@ -264,7 +263,7 @@ Public Class JobTests
             Assert.Equal({"更新しました"}, Click(form.Button13))
         End Using
         Using form As Form1 = Start(fresh:=False)
-            Assert.Equal({255, 10, 0, 0, 0, 0, 0, 20}, {form.TrackBar1, form.TrackBar2, form.TrackBar3, form.TrackBar4, form.TrackBar5, form.TrackBar6, form.TrackBar7, form.TrackBar8}.Select(Function(b) b.Value))
+            Assert.Equal({255, 10, 0, 0, 0, 0, 0, 20}, Bars(form).Select(Function(b) b.Value))
             Assert.Equal(Color.FromArgb(255, 10, 0, 0), form.PictureBox4.BackColor)
             Assert.Equal("5", form.TextBox21.Text)
             Assert.Equal("4", form.TextBox26.Text)

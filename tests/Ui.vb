@@ -71,6 +71,10 @@ Public Module Ui
         Return Click(form.Button3)
     End Function
 
+    Public Function Bars(ByVal form As Form1) As TrackBar()
+        Return {form.TrackBar1, form.TrackBar2, form.TrackBar3, form.TrackBar4, form.TrackBar5, form.TrackBar6, form.TrackBar7, form.TrackBar8}
+    End Function
+
     Public Function Field(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
