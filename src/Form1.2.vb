@@ -559,6 +559,7 @@ Partial Public Class Form1
                 End If
             Next i
         End While
+        bb = 2
 
         ListBox4.Items.Add("1食前 ," & bma)   ''' Listboxはただの確認用
         ListBox4.Items.Add("1食前 ," & bmt)   ''' Listboxはただの確認用
@@ -627,6 +628,7 @@ Partial Public Class Form1
                 ' This needs at least ten columns; column 9 gets the wide width.
                 .Columns(9).Width = 300
             End With
+            MDB_SHOW = 2
         End Using
     End Function
 

@@ -180,8 +180,8 @@ Partial Public Class Form1
         mdbname = TextBox1.Text & "\" & TextBox2.Text
         MDB_READ(mdbname)
         MDB_SHOW(mdbname)
-        ' Refresh raises Paint so the chart is redrawn after the read.
-        Me.Refresh()
+        ' Refresh raises PictureBox1's Paint so the chart is redrawn after the read.
+        PictureBox1.Refresh()
 
     End Sub
 
@@ -191,6 +191,7 @@ Partial Public Class Form1
         ' Both the print path and the preview path force portrait before showing their dialog.
         PrintDocument1.DefaultPageSettings.Landscape = False
         PrintDialog1.PrintToFile = False
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         If PrintDialog1.ShowDialog = DialogResult.OK Then
             PrintDocument1.Print()
 
@@ -498,6 +499,7 @@ Partial Public Class Form1
         PrintPreviewDialog1.WindowState = FormWindowState.Maximized
         ' A zoom of 1 shows the preview at actual size.
         PrintPreviewDialog1.PrintPreviewControl.Zoom = 1
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         PrintPreviewDialog1.ShowDialog()
     End Sub
 
@@ -505,6 +507,7 @@ Partial Public Class Form1
         PrintDialog2.Document = PrintDocument2
         PrintDocument2.DefaultPageSettings.Landscape = False
         PrintDialog2.PrintToFile = False
+        PrintDocument2.PrintController = New System.Drawing.Printing.StandardPrintController
         If PrintDialog2.ShowDialog = DialogResult.OK Then
             PrintDocument2.Print()
 

@@ -19,6 +19,7 @@ Partial Public Class Form1
         PrintPreviewDialog2.WindowState = FormWindowState.Maximized
         'Windows標準の印刷プレビュー画面を表示する
         PrintPreviewDialog2.PrintPreviewControl.Zoom = 1.0
+        PrintDocument2.PrintController = New System.Drawing.Printing.StandardPrintController
         PrintPreviewDialog2.ShowDialog()
     End Sub
 

@@ -478,6 +478,7 @@ Partial Class Form1
         'DateTimePicker1
         '
         Me.DateTimePicker1.Location = New System.Drawing.Point(60, 8)
+        Me.DateTimePicker1.CalendarFont = New System.Drawing.Font("DejaVu Sans", 11.0!)
         Me.DateTimePicker1.Size = New System.Drawing.Size(150, 20)
         '
         'Label2

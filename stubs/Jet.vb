@@ -37,7 +37,7 @@ Namespace Global.ADOX
         Public Sub Append(ByVal tbl As Table)
             Dim sql As New List(Of String)
             For Each col As Column In tbl.Columns.List
-                sql.Add("[" & col.Name & "] " & If(col.Type = DataTypeEnum.adInteger, "INT", "NVARCHAR(" & col.DefinedSize & ")"))
+                sql.Add("[" & col.Name & "] " & If(col.Type = DataTypeEnum.adInteger, "INTEGER", "NVARCHAR(" & col.DefinedSize & ")"))
             Next
             If tbl.Keys.Count > 0 Then sql.Add("PRIMARY KEY ([" & String.Join("], [", tbl.Keys) & "])")
             Using cnn As SqliteConnection = ADODB.Jet.Connect(connectString)

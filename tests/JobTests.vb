@@ -122,9 +122,9 @@ Public Class JobTests
         Using form As Form1 = Start(), other As Form1 = Start(fresh:=False)
             Save(other, Date.Today.AddDays(-2), "100")
             Save(other, Date.Today.AddDays(-1), "200")
-            Click(form.Button5)
+            Assert.Equal({"更新しました"}, Click(form.Button5))
             Assert.Equal(50, Field(form, "bheikin")(1, 8))
-            Click(form.Button6)
+            Assert.Equal({"更新しました"}, Click(form.Button6))
             Assert.Equal({Date.Today.AddDays(-1).ToString("yyyyMMdd"), Date.Today.AddDays(-2).ToString("yyyyMMdd")},
                          form.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString()))
         End Using
@@ -141,7 +141,13 @@ Public Class JobTests
             ' Ten days up to tomorrow: today is one day back from the right end, at 590.
             form.TextBox15.Text = "10"
             form.DateTimePicker1.Value = Date.Now.AddDays(1)
+            ' The page is shown and painted first: the button itself must repaint the chart.
+            form.TabControl1.SelectedTab = form.TabPage2
+            Application.DoEvents()
+            Dim paints As Integer = 0
+            AddHandler form.PictureBox1.Paint, Sub() paints += 1
             Click(form.Button8)
+            Assert.Equal(1, paints)
             chart = Drawn(form.PictureBox1)
             Assert.True(IsBlue(chart.GetPixel(590, 390)))
             Assert.False(IsBlue(chart.GetPixel(650, 390)))
@@ -177,20 +183,15 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub PrintTheCharts()
+    Public Sub PrintThenPreviewTheCharts()
         Using form As Form1 = Start()
             Save(form, Date.Today, "290", "290", "290", "290", "440", "440", "440")
             AssertChartsPage(Printed(Sub() Click(form.Button9)))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub PreviewTheCharts()
-        Using form As Form1 = Start()
-            Save(form, Date.Today, "290", "290", "290", "290", "440", "440", "440")
+            Dim sent As String = Jobs()
             Preview = Nothing
             Click(form.Button10)
             AssertChartsPage(Preview)
+            Assert.Equal(sent, Jobs())
         End Using
     End Sub
 
@@ -220,18 +221,14 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub PrintTheTable()
+    Public Sub PreviewThenPrintTheTable()
         Using form As Form1 = TableForm()
-            AssertTablePage(form, Printed(Sub() Click(form.Button12)))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub PreviewTheTable()
-        Using form As Form1 = TableForm()
+            Dim sent As String = Jobs()
             Preview = Nothing
             Click(form.Button11)
             AssertTablePage(form, Preview)
+            Assert.Equal(sent, Jobs())
+            AssertTablePage(form, Printed(Sub() Click(form.Button12)))
         End Using
     End Sub
 

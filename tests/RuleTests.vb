@@ -47,11 +47,11 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub AveragesLeaveOutReadingsThatAreNoNumbersAndDaysAfterThePickedOne()
+    Public Sub AveragesLeaveOutReadingsThatAreNoNumbersAndDaysAfterThePickedOneSavedFirst()
         Using form As Form1 = Start()
+            Save(form, Date.Today, "400", "100", "100", "100", "100", "100", "100")
             Save(form, Date.Today.AddDays(-2), "100", "100", "100", "100", "100", "100", "100")
             Save(form, Date.Today.AddDays(-1), "高め", "100", "100", "100", "100", "100", "100")
-            Save(form, Date.Today, "400", "100", "100", "100", "100", "100", "100")
             form.DateTimePicker1.Value = Date.Now.AddDays(-1)
             Click(form.Button8)
             Drawn(form.PictureBox2)

@@ -19,7 +19,8 @@ Public Module Ui
     End Function
 
     ' Does act; each message box that it opens is closed and its text returned, a dialog is
-    ' answered with OK, and a print preview is kept in Preview and closed.
+    ' answered with OK, and a print preview's first page, where it shows one, is kept in Preview
+    ' and the preview closed.
     Public Function Answer(ByVal act As Action) As List(Of String)
         Dim texts As New List(Of String)
         Dim timer As New Timer With {.Interval = 100}
@@ -33,7 +34,7 @@ Public Module Ui
                     ElseIf TypeOf f Is PrintPreviewDialog Then
                         Dim pages As Printing.PreviewPageInfo() = Field(CType(f, PrintPreviewDialog).PrintPreviewControl, "page_infos")
                         If pages IsNot Nothing Then
-                            Preview = New Bitmap(pages(0).Image)
+                            If pages.Length > 0 Then Preview = New Bitmap(pages(0).Image)
                             f.Close()
                         End If
                     ElseIf f.AcceptButton IsNot Nothing Then
@@ -107,6 +108,12 @@ Public Module Ui
             Next
         Next
         Throw New TimeoutException("no PDF printed into " & pdf)
+    End Function
+
+    ' The print jobs sent so far, as the printer lists them.
+    Public Function Jobs() As String
+        Dim lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-W all -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Return lpstat.StandardOutput.ReadToEnd()
     End Function
 
     Public Function IsBlue(ByVal c As Color) As Boolean
