@@ -36,6 +36,7 @@ Namespace Global.ADOX
 
         Public Sub Append(ByVal tbl As Table)
             Dim sql As New List(Of String)
+            ' An INTEGER key is SQLite's row id, so a SELECT gives the rows in key order, as Jet does.
             For Each col As Column In tbl.Columns.List
                 sql.Add("[" & col.Name & "] " & If(col.Type = DataTypeEnum.adInteger, "INTEGER", "NVARCHAR(" & col.DefinedSize & ")"))
             Next
