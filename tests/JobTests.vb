@@ -187,11 +187,7 @@ Public Class JobTests
         Using form As Form1 = Start()
             Save(form, Date.Today, "290", "290", "290", "290", "440", "440", "440")
             AssertChartsPage(Printed(Sub() Click(form.Button9)))
-            Dim sent As String = Jobs()
-            Preview = Nothing
-            Click(form.Button10)
-            AssertChartsPage(Preview)
-            Assert.Equal(sent, Jobs())
+            AssertChartsPage(Previewed(Sub() Click(form.Button10)))
         End Using
     End Sub
 
@@ -223,11 +219,7 @@ Public Class JobTests
     <Fact>
     Public Sub PreviewThenPrintTheTable()
         Using form As Form1 = TableForm()
-            Dim sent As String = Jobs()
-            Preview = Nothing
-            Click(form.Button11)
-            AssertTablePage(form, Preview)
-            Assert.Equal(sent, Jobs())
+            AssertTablePage(form, Previewed(Sub() Click(form.Button11)))
             AssertTablePage(form, Printed(Sub() Click(form.Button12)))
         End Using
     End Sub

@@ -110,6 +110,15 @@ Public Module Ui
         Throw New TimeoutException("no PDF printed into " & pdf)
     End Function
 
+    ' The page that act shows in a print preview, which sends nothing to the printer.
+    Public Function Previewed(ByVal act As Action) As Bitmap
+        Dim sent As String = Jobs()
+        Preview = Nothing
+        Answer(act)
+        Assert.Equal(sent, Jobs())
+        Return Preview
+    End Function
+
     ' The print jobs sent so far, as the printer lists them.
     Public Function Jobs() As String
         Dim lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-W all -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
