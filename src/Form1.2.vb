@@ -130,7 +130,7 @@ Partial Public Class Form1
         TextBox2.Text = "data.mdb"
         Dim editfils As Boolean
         Dim selectfile As Integer
-        editfils = My.Computer.FileSystem.FileExists("data.mdb")
+        editfils = My.Computer.FileSystem.FileExists(fi.DirectoryName + "\" + "data.mdb")
         Database = fi.DirectoryName + "\" + "data.mdb"
 
         If Not editfils Then
@@ -398,19 +398,23 @@ Partial Public Class Form1
         Dim koman As New OleDb.OleDbCommand
         koman.Connection = konxn
         koman.CommandText = "Select * from dataTable"
-        konxn.Open()   ' DATABASEを開く
+        Try
+            konxn.Open()   ' DATABASEを開く
+        Catch ex As Exception
+            Return bb
+        End Try
 
         Dim odr As OleDb.OleDbDataReader = koman.ExecuteReader()
         Dim valChar(2000000, 15) As String
-        Dim start_ As Integer = CInt(TextBox15.Text)
+        Dim start_ As Integer = Val(TextBox15.Text)
         ' maisu is only used for the day value listed in ListBox2.
         Dim maisu As Integer = start_ * (-1)
         Dim ost(1000, 20) As String
         Dim hen As Boolean
-        Dim agef As Integer = CInt(TextBox17.Text)
-        Dim aget As Integer = CInt(TextBox18.Text)
-        Dim ageb As Integer = CInt(TextBox19.Text)
-        Dim aget2 As Integer = CInt(TextBox20.Text)
+        Dim agef As Integer = Val(TextBox17.Text)
+        Dim aget As Integer = Val(TextBox18.Text)
+        Dim ageb As Integer = Val(TextBox19.Text)
+        Dim aget2 As Integer = Val(TextBox20.Text)
         Dim j3 As Integer = 0
 
         w11 = 0
@@ -439,6 +443,7 @@ Partial Public Class Form1
         amn = 0
         aln = 0
         adn = 0
+        bwn = 0
 
         While (odr.Read())   'データを繰り返し読み込む()
             ' The yyyyMMdd key gets slashes inserted at positions 4 and 7 to become yyyy/MM/dd
@@ -449,7 +454,7 @@ Partial Public Class Form1
             ' If the parse fails, IDIDID stays Date.MinValue and iid is very large. The row still
             ' adds to the totals, but the iid <= 1000 check keeps it out of the chart arrays.
             hen = Date.TryParse(ID, IDIDID)
-            Dim day As Date = IDIDID.AddDays(maisu).ToString
+            Dim day As Date = IDIDID.AddDays(If(hen, maisu, 0)).ToString
             ' ts.Days drops the partial day, and the picker value carries a time of day. A record
             ' two calendar days back from a picked time of 14:00 gives 2 days 14 hours, so iid is
             ' 2.
@@ -498,6 +503,7 @@ Partial Public Class Form1
                 amn -= w22
                 aln -= w44
                 adn -= w66
+                bwn -= w88
 
                 ' Integer / Integer gives a Double here. A zero count yields NaN or Infinity, CInt
                 ' then throws, and every average after that one in this block keeps its earlier
@@ -559,6 +565,8 @@ Partial Public Class Form1
                 End If
             Next i
         End While
+        odr.Close()
+        konxn.Close()
         bb = 2
 
         ListBox4.Items.Add("1食前 ," & bma)   ''' Listboxはただの確認用
@@ -614,7 +622,11 @@ Partial Public Class Form1
             cmd.CommandText = "SELECT * from " & tblName
             dp.SelectCommand = cmd
             ' Fill opens and closes the connection itself.
-            dp.Fill(ds, tblName)
+            Try
+                dp.Fill(ds, tblName)
+            Catch ex As Exception
+                Return 0
+            End Try
             DataGridView1.DataSource = ds
             DataGridView1.DataMember = tblName
             With DataGridView1
@@ -637,13 +649,16 @@ Partial Public Class Form1
     ''' from aget2 at 0 up to aget at 600.
     ''' </summary>
     Public Sub formView_Paint2(sender As Object, e As PaintEventArgs) Handles Me.Paint, PictureBox1.Paint
+        ' The chart waits until each of its boxes holds a number, as while one is retyped.
+        If Not (IsNumeric(TextBox15.Text) And IsNumeric(TextBox17.Text) And IsNumeric(TextBox18.Text) And IsNumeric(TextBox19.Text) And
+                IsNumeric(TextBox20.Text) And IsNumeric(TextBox21.Text) And IsNumeric(TextBox26.Text)) Then Exit Sub
         Dim pnblack As Pen
         pnblack = New Pen(Color.Black)
         tensen.DashStyle = Drawing2D.DashStyle.Dot
         Dim pnred As Pen
         Dim pnblue As Pen
         ' TextBox26 (line width) and TextBox21 (point radius) come from setting.doc fields 9 and
-        ' 8. CInt throws on non-numeric text.
+        ' 8.
         Dim kakujikan As Integer = CInt(TextBox26.Text)  '    太さ指定文字列を数値に変換
         pnred = New Pen(Color.Red, kakujikan)    '   数値を引数に
         pnblue = New Pen(Color.Blue, kakujikan)    '   数値を引数に

@@ -9,6 +9,8 @@ Partial Public Class Form1
     Public Sub formView_Paint3(ByVal sender As System.Object, _
         ByVal e As System.Windows.Forms.PaintEventArgs) _
         Handles Me.Paint, PictureBox2.Paint
+        ' The chart waits until each layout box holds a number, as while one is retyped.
+        If Not (IsNumeric(TextBox17.Text) And IsNumeric(TextBox18.Text) And IsNumeric(TextBox19.Text) And IsNumeric(TextBox20.Text)) Then Exit Sub
         'フォントを作成する
         Dim fnt6 As New System.Drawing.Font("MS 明朝", 8)
 
@@ -23,8 +25,7 @@ Partial Public Class Form1
         Dim StringVal$
         Dim Coord_X_circle As Integer
 
-        ' The layout comes from text boxes by implicit conversion. Text that is not a whole number
-        ' throws on every paint.
+        ' The layout comes from text boxes by implicit conversion.
         Dim startpoint As Integer = TextBox17.Text
         Dim Coord_Y_Start As Integer = TextBox18.Text
         Dim Coord_X_Day_End As Integer = TextBox19.Text
@@ -150,6 +151,10 @@ Partial Public Class Form1
             g.DrawLine(pngray, startpoint, Coord_X_circle, Coord_X_Day_End, Coord_X_circle)
             g.DrawString(StringVal$, fnt6, Brushes.Black, startpoint - 5 - e.Graphics.MeasureString(StringVal$, fnt6).Width, (Coord_Y_Day_End - Coord_Y_Start) * (600 - i) / 600 + Coord_Y_Start - 6)
         Next
+        fnt6.Dispose()
+        penCircle_blue.Dispose()
+        penCircle_red.Dispose()
+        penLine.Dispose()
 
     End Sub
 
@@ -202,11 +207,14 @@ Partial Public Class Form1
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         Static counter As Integer = 2
+        ' The page waits until each of its boxes holds a number.
+        If Not (IsNumeric(TextBox15.Text) And IsNumeric(TextBox21.Text) And IsNumeric(TextBox22.Text) And IsNumeric(TextBox23.Text) And IsNumeric(TextBox24.Text) And IsNumeric(TextBox25.Text) And
+                IsNumeric(TextBox26.Text) And IsNumeric(TextBox27.Text) And IsNumeric(TextBox29.Text) And IsNumeric(TextBox30.Text) And IsNumeric(TextBox31.Text)) Then Exit Sub
         Dim penAxis As New Pen(Color.Black)
         Dim penGray As New Pen(Color.Gray)
         penGray.DashStyle = Drawing2D.DashStyle.Dot
 
-        ' Line thickness for both trend series comes from TextBox26 and must be a whole number.
+        ' Line thickness for both trend series comes from TextBox26.
         Dim Penwidth As Integer = TextBox26.Text     '線の太さ
         Dim Penred As New Pen(Color.Red, Penwidth)
         Dim Penblue As New Pen(Color.Blue, Penwidth)

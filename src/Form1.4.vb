@@ -64,7 +64,7 @@ Partial Public Class Form1
         ' Heading positions follow the grid's column widths, so the printout keeps the on-screen
         ' widths. The grid needs at least ten columns.
         For x = 0 To 9
-            g.DrawString(koumoku(x), New Font("ＭＳ Ｐゴシック", 9), Brushes.Black, moji, yokoHatigatu - 20)
+            g.DrawString(koumoku(x), fnt2, Brushes.Black, moji, yokoHatigatu - 20)
             moji = moji + DataGridView1.Columns(x).Width
         Next
 
@@ -73,9 +73,8 @@ Partial Public Class Form1
         Dim hidarimoji As Integer = 0
         Dim z As Integer
         Dim EndOfPoint As Integer
+        ListBox7.Items.Clear()
         For z = 0 To DataGridView1.Rows.Count - 1
-
-            moji = e.MarginBounds.Left
 
             hidarimoji = e.MarginBounds.Left
 
@@ -101,10 +100,11 @@ Partial Public Class Form1
                 si = y.ToString
                 EndOfPoint = Int32.Parse(si)
             Catch ex As Exception
-
+                EndOfPoint = 0
             End Try
 
             If EndOfPoint > 0 Then
+                moji = e.MarginBounds.Left
 
                 Dim j As Integer
                 For j = 0 To 8
@@ -150,6 +150,8 @@ Partial Public Class Form1
                     If j = 2 Or j = 4 Or j = 6 Then
                         e.Graphics.FillRectangle(Sbb, moji, yokoHatigatu - DataGridView1.Rows(z).Height - 5, DataGridView1.Columns(j).Width, DataGridView1.Rows(z).Height)
                     End If
+                    SB.Dispose()
+                    Sbb.Dispose()
 
                     moji = moji + DataGridView1.Columns(j).Width
 
@@ -204,6 +206,8 @@ Partial Public Class Form1
         ' Everything goes on this one page. Rows that run past the bottom of the page are not
         ' carried to another.
         e.HasMorePages = False
+        pn.Dispose()
+        fnt2.Dispose()
 
     End Sub
 

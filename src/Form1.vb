@@ -251,10 +251,12 @@ Partial Public Class Form1
 
         Catch ex As Exception
             '例外が発生した時の処理
-
+            MDB_INSERTUPDATE = 0
         End Try
 
         '後処理
+        If rst.State = ADODB.ObjectStateEnum.adStateOpen Then rst.Close()
+        If cnn.State = ADODB.ObjectStateEnum.adStateOpen Then cnn.Close()
         cnn = Nothing
         rst = Nothing
 
@@ -324,6 +326,8 @@ Partial Public Class Form1
         End Try
 
         '後処理
+        If rst.State = ADODB.ObjectStateEnum.adStateOpen Then rst.Close()
+        If cnn.State = ADODB.ObjectStateEnum.adStateOpen Then cnn.Close()
         cnn = Nothing
         rst = Nothing
     End Function
@@ -345,14 +349,13 @@ Partial Public Class Form1
         Dim pstrCnn As String       'データベース･ファイルに接続
         pstrCnn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & PistrMakPath & ";Jet OLEDB:Engine Type=5;"
 
-        'コネクションオープン
-        cnn.Open(pstrCnn)
-
-        '該当のデータを検索
-        strSQL = "Select * from " & strTableName & " where " & "日付" & " = " & CLng(ID)
-        rst.Open(strSQL, cnn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-
         Try
+            'コネクションオープン
+            cnn.Open(pstrCnn)
+
+            '該当のデータを検索
+            strSQL = "Select * from " & strTableName & " where " & "日付" & " = " & CLng(ID)
+            rst.Open(strSQL, cnn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
 
             'レコードがなければ2を返す
             If rst.EOF Then
@@ -379,10 +382,12 @@ Partial Public Class Form1
 
         Catch ex As Exception
             '例外が発生した時の処理
-
+            MDB_DELETE = 0
         End Try
 
         '後処理
+        If rst.State = ADODB.ObjectStateEnum.adStateOpen Then rst.Close()
+        If cnn.State = ADODB.ObjectStateEnum.adStateOpen Then cnn.Close()
         cnn = Nothing
         rst = Nothing
     End Function

@@ -110,6 +110,11 @@ Namespace Global.ADODB
         adAffectCurrent = 1
     End Enum
 
+    Public Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
+    End Enum
+
     Friend Module Jet
         ' The file named by a Jet connection string; backslashes are folder separators, as Jet takes them.
         Function DataSource(ByVal connectString As String) As String
@@ -134,6 +139,16 @@ Namespace Global.ADODB
             Db = Connect(connectionString)
             Db.Open()
         End Sub
+
+        Public ReadOnly Property State As ObjectStateEnum
+            Get
+                Return If(Db IsNot Nothing AndAlso Db.State = ConnectionState.Open, ObjectStateEnum.adStateOpen, ObjectStateEnum.adStateClosed)
+            End Get
+        End Property
+
+        Public Sub Close()
+            Db.Dispose()
+        End Sub
     End Class
 
     Public Class ConnectionClass
@@ -143,12 +158,13 @@ Namespace Global.ADODB
     ' Rows of a query, edited in memory and written back by Update.
     Public Class Recordset
         Private adapter As SqliteDataAdapter
+        Private builder As SqliteCommandBuilder
         Private ReadOnly table As New DataTable
         Private added As DataRow
 
         Public Sub Open(ByVal source As String, ByVal activeConnection As Connection, ByVal cursorType As CursorTypeEnum, ByVal lockType As LockTypeEnum)
             adapter = New SqliteDataAdapter(source, activeConnection.Db) With {.MissingSchemaAction = MissingSchemaAction.AddWithKey}
-            Dim builder As New SqliteCommandBuilder(adapter)
+            builder = New SqliteCommandBuilder(adapter)
             adapter.Fill(table)
         End Sub
 
@@ -179,8 +195,18 @@ Namespace Global.ADODB
             adapter.Update(table)
         End Sub
 
+        Public ReadOnly Property State As ObjectStateEnum
+            Get
+                Return If(adapter IsNot Nothing, ObjectStateEnum.adStateOpen, ObjectStateEnum.adStateClosed)
+            End Get
+        End Property
+
+        ' Its commands go with it, as a statement left open keeps the file open.
         Public Sub Close()
+            builder.Dispose()
+            adapter.SelectCommand.Dispose()
             adapter.Dispose()
+            adapter = Nothing
         End Sub
     End Class
 
@@ -219,6 +245,10 @@ Namespace Global.System.Data.OleDb
             Db.Open()
         End Sub
 
+        Public Sub Close()
+            Db.Dispose()
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
             If Db IsNot Nothing Then Db.Dispose()
         End Sub
@@ -230,7 +260,8 @@ Namespace Global.System.Data.OleDb
         Public CommandText As String
 
         Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader With {.Reader = New SqliteCommand(CommandText, Connection.Db).ExecuteReader()}
+            Dim command As New SqliteCommand(CommandText, Connection.Db)
+            Return New OleDbDataReader With {.Command = command, .Reader = command.ExecuteReader()}
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -238,6 +269,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Public Class OleDbDataReader
+        Friend Command As SqliteCommand
         Friend Reader As SqliteDataReader
 
         Public Function Read() As Boolean
@@ -255,6 +287,11 @@ Namespace Global.System.Data.OleDb
                 Return Reader.FieldCount
             End Get
         End Property
+
+        Public Sub Close()
+            Reader.Close()
+            Command.Dispose()
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
@@ -263,8 +300,8 @@ Namespace Global.System.Data.OleDb
 
         ' Opens and closes its own connection.
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
-            Using cnn As SqliteConnection = ADODB.Jet.Connect(SelectCommand.Connection.ConnectionString)
-                Return New SqliteDataAdapter(SelectCommand.CommandText, cnn).Fill(dataSet, srcTable)
+            Using cnn As SqliteConnection = ADODB.Jet.Connect(SelectCommand.Connection.ConnectionString), command As New SqliteCommand(SelectCommand.CommandText, cnn)
+                Return New SqliteDataAdapter(command).Fill(dataSet, srcTable)
             End Using
         End Function
 

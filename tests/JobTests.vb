@@ -85,6 +85,7 @@ Public Class JobTests
             Assert.Equal("100", form.TextBox7.Text)
             Assert.Equal("200", form.TextBox11.Text)
             Assert.Equal("外食", form.TextBox4.Text)
+            Assert.Equal("", DatabaseHandles())
         End Using
     End Sub
 
@@ -104,6 +105,7 @@ Public Class JobTests
             Assert.Equal({"追加しました"}, Save(form, Date.Today, "100", "110", "120", "130", "140", "150", "160", "60.5"))
             Dim row As DataGridViewRow = form.DataGridView1.Rows(0)
             Assert.Equal({Today, "100", "140", "110", "150", "120", "160", "130", "60.5"}, Enumerable.Range(0, 9).Select(Function(i) row.Cells(i).Value.ToString()))
+            Assert.Equal("", DatabaseHandles())
         End Using
     End Sub
 
@@ -114,18 +116,26 @@ Public Class JobTests
             Assert.Equal({"削除しました"}, Click(form.Button4))
             Assert.Equal("", form.TextBox7.Text)
             Assert.Equal(0, form.DataGridView1.Rows.Count)
+            Assert.Equal("", DatabaseHandles())
+            ' A name typed for a database not yet made.
+            form.TextBox2.Text = "new.mdb"
+            Assert.Equal({"削除失敗！"}, Click(form.Button4))
         End Using
     End Sub
 
     <Fact>
     Public Sub ReadAndShowListNewestFirst()
         Using form As Form1 = Start(), other As Form1 = Start(fresh:=False)
+            ' A key saved under a month/day/year date, which is no date here.
+            other.TextBox3.Text = "12152026"
+            Type(other, "100")
+            Click(other.Button3)
             Save(other, Date.Today.AddDays(-2), "100")
             Save(other, Date.Today.AddDays(-1), "200")
             Assert.Equal({"更新しました"}, Click(form.Button5))
             Assert.Equal(50, Field(form, "bheikin")(1, 8))
             Assert.Equal({"更新しました"}, Click(form.Button6))
-            Assert.Equal({Date.Today.AddDays(-1).ToString("yyyyMMdd"), Date.Today.AddDays(-2).ToString("yyyyMMdd")},
+            Assert.Equal({Date.Today.AddDays(-1).ToString("yyyyMMdd"), Date.Today.AddDays(-2).ToString("yyyyMMdd"), "12152026"},
                          form.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString()))
         End Using
     End Sub
@@ -151,6 +161,11 @@ Public Class JobTests
             chart = Drawn(form.PictureBox1)
             Assert.True(IsBlue(chart.GetPixel(590, 390)))
             Assert.False(IsBlue(chart.GetPixel(650, 390)))
+            ' A layout box cleared to type a new value.
+            form.TextBox17.Text = ""
+            Click(form.Button8)
+            Drawn(form.PictureBox1)
+            Drawn(form.PictureBox2)
         End Using
     End Sub
 
@@ -221,6 +236,13 @@ Public Class JobTests
         Using form As Form1 = TableForm()
             AssertTablePage(form, Previewed(Sub() Click(form.Button11)))
             AssertTablePage(form, Printed(Sub() Click(form.Button12)))
+            ' Sorted oldest first, today's row comes last and is left out: the top border still
+            ' runs from the left margin to the last column's edge at 720.
+            form.DataGridView1.Sort(form.DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
+            Dim page As Bitmap = Previewed(Sub() Click(form.Button11))
+            Dim scale As Double = page.Width / 827
+            Dim top As Integer = 145 - form.DataGridView1.Rows(1).Height
+            Assert.True(Enumerable.Range(-1, 3).Any(Function(d) page.GetPixel(CInt(700 * scale), CInt(top * scale) + d).R < 200))
         End Using
     End Sub
 

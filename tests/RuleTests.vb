@@ -12,10 +12,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub ASaveFailsForAReadingLongerThanItsColumnOrADayWithNothingInIt()
+    Public Sub ASaveFailsForAReadingLongerThanItsColumnADayWithNothingInItOrARowThatTheDatabaseRefuses()
         Using form As Form1 = Start()
             Assert.Equal({"追加更新失敗！"}, Save(form, Date.Today, "12345678901"))
             Assert.Equal({"追加更新失敗！"}, Save(form, Date.Today))
+            Using db As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & IO.Path.Combine(Folder, "data.mdb"))
+                db.Open()
+                Using rule As New Mono.Data.Sqlite.SqliteCommand("CREATE TRIGGER rule BEFORE INSERT ON dataTable BEGIN SELECT RAISE(ABORT, 'refused'); END", db)
+                    rule.ExecuteNonQuery()
+                End Using
+            End Using
+            Assert.Equal({"追加更新失敗！"}, Save(form, Date.Today, "100"))
             Assert.Equal(0, form.DataGridView1.Rows.Count)
         End Using
     End Sub

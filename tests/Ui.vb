@@ -125,6 +125,12 @@ Public Module Ui
         Return lpstat.StandardOutput.ReadToEnd()
     End Function
 
+    ' The files named data.mdb that the program holds open.
+    Public Function DatabaseHandles() As String
+        Dim find As Process = Process.Start(New ProcessStartInfo("find", "/proc/" & Process.GetCurrentProcess().Id & "/fd -lname *data.mdb") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Return find.StandardOutput.ReadToEnd()
+    End Function
+
     Public Function IsBlue(ByVal c As Color) As Boolean
         Return c.B > 200 AndAlso c.R < 60 AndAlso c.G < 60
     End Function
