@@ -60,7 +60,7 @@ Partial Public Class Form1
     Dim pngray As Pen = New Pen(Color.Gray)
     Dim tensen As Pen = New Pen(Color.Gray)
 
-    Dim linecc() As String
+    Dim settingFields() As String
 
     Friend WithEvents TextBox3 As TextBox
     Friend WithEvents TextBox4 As TextBox
@@ -109,15 +109,12 @@ Partial Public Class Form1
             ' Encoding.Default is the system ANSI code page.
             str = System.Text.Encoding.Default.GetString(ContentsBytes)
 
-            Dim page1 As Integer = str.IndexOf("//**")
-            Dim page As Integer = str.IndexOf("//--")
+            Dim newsStart As Integer = str.IndexOf("//**")
+            Dim newsEnd As Integer = str.IndexOf("//--")
 
-            Dim iii As String = str.Substring(page1 + 5, page - page1 - 5)
-
-            TextBox5.Text = iii
+            TextBox5.Text = str.Substring(newsStart + 5, newsEnd - newsStart - 5)
         Catch ex As Exception
-            Dim iii As String = "更新情報を取得できません。"
-            TextBox5.Text = iii
+            TextBox5.Text = "更新情報を取得できません。"
         End Try
 
         Dim strTmp As String
@@ -128,15 +125,15 @@ Partial Public Class Form1
         TextBox1.Text = Path
         Dim Database As String
         TextBox2.Text = "data.mdb"
-        Dim editfils As Boolean
+        Dim databaseExists As Boolean
         Dim selectfile As Integer
-        editfils = My.Computer.FileSystem.FileExists(fi.DirectoryName + "\" + "data.mdb")
+        databaseExists = My.Computer.FileSystem.FileExists(fi.DirectoryName + "\" + "data.mdb")
         Database = fi.DirectoryName + "\" + "data.mdb"
 
-        If Not editfils Then
-            Dim cccc As Boolean      ' ACCESS 作ります
-            cccc = MDB_CRTDATABASE(Database)
-            If cccc = True Then      ''' 作れなかった時の処理
+        If Not databaseExists Then
+            Dim created As Boolean      ' ACCESS 作ります
+            created = MDB_CRTDATABASE(Database)
+            If created = True Then      ''' 作れなかった時の処理
                 MsgBox("data.mdbを作成しました")
             Else
                 MsgBox("data.mdb作成に失敗！")
@@ -161,7 +158,7 @@ Partial Public Class Form1
         TextBox12.Text = al
         TextBox13.Text = ad
         TextBox14.Text = bw
-        TextBox4.Text = Simei
+        TextBox4.Text = Memo
 
 
         Dim readfiles As Integer
@@ -184,11 +181,11 @@ Partial Public Class Form1
         Label41.Text = TrackBar7.Value
         Label42.Text = TrackBar8.Value
 
-        Dim bbb As Boolean
+        Dim settingExists As Boolean
         ' An empty setting.doc lets the reader below open without error. With no lines in it, the
         ' TrackBar defaults stay.
-        bbb = My.Computer.FileSystem.FileExists("setting.doc")
-        If Not bbb Then
+        settingExists = My.Computer.FileSystem.FileExists("setting.doc")
+        If Not settingExists Then
             Dim settingf As String
             Dim sw As StreamWriter
             settingf = "setting.doc"
@@ -205,41 +202,40 @@ Partial Public Class Form1
             ' line width. Every line overwrites the one before, so the last line wins.
             Do While rs.EndOfStream <> True
                 Dim str As String = rs.ReadLine
-                linecc = str.Split(",")
+                settingFields = str.Split(",")
 
-                Label35.Text = linecc(0)
-                Label36.Text = linecc(1)
-                Label37.Text = linecc(2)
-                Label38.Text = linecc(3)
-                Label39.Text = linecc(4)
-                Label40.Text = linecc(5)
-                Label41.Text = linecc(6)
-                Label42.Text = linecc(7)
-                TextBox21.Text = linecc(8)
-                TextBox26.Text = linecc(9)
+                Label35.Text = settingFields(0)
+                Label36.Text = settingFields(1)
+                Label37.Text = settingFields(2)
+                Label38.Text = settingFields(3)
+                Label39.Text = settingFields(4)
+                Label40.Text = settingFields(5)
+                Label41.Text = settingFields(6)
+                Label42.Text = settingFields(7)
+                TextBox21.Text = settingFields(8)
+                TextBox26.Text = settingFields(9)
 
-                Dim xyz As Integer = Integer.Parse(Label35.Text)
-                Dim xyz2 As Integer = Integer.Parse(linecc(1))
-                Dim xyz3 As Integer = Integer.Parse(linecc(2))
-                Dim xyz4 As Integer = Integer.Parse(linecc(3))
-                Dim abc As Integer = Integer.Parse(linecc(4))
-                Dim abc2 As Integer = Integer.Parse(linecc(5))
-                Dim abc3 As Integer = Integer.Parse(linecc(6))
-                Dim abc4 As Integer = Integer.Parse(linecc(7))
+                Dim alpha1 As Integer = Integer.Parse(Label35.Text)
+                Dim red1 As Integer = Integer.Parse(settingFields(1))
+                Dim green1 As Integer = Integer.Parse(settingFields(2))
+                Dim blue1 As Integer = Integer.Parse(settingFields(3))
+                Dim alpha2 As Integer = Integer.Parse(settingFields(4))
+                Dim red2 As Integer = Integer.Parse(settingFields(5))
+                Dim green2 As Integer = Integer.Parse(settingFields(6))
+                Dim blue2 As Integer = Integer.Parse(settingFields(7))
 
-                Dim cccc As String = linecc(8)       '   point径指定
 
 
                 ' A value outside a TrackBar's Minimum to Maximum range throws, and the empty
                 ' Catch then skips the rest of the settings.
-                TrackBar1.Value = xyz
-                TrackBar2.Value = xyz2
-                TrackBar3.Value = xyz3
-                TrackBar4.Value = xyz4
-                TrackBar5.Value = abc
-                TrackBar6.Value = abc2
-                TrackBar7.Value = abc3
-                TrackBar8.Value = abc4
+                TrackBar1.Value = alpha1
+                TrackBar2.Value = red1
+                TrackBar3.Value = green1
+                TrackBar4.Value = blue1
+                TrackBar5.Value = alpha2
+                TrackBar6.Value = red2
+                TrackBar7.Value = green2
+                TrackBar8.Value = blue2
                 PictureBox4.BackColor = Color.FromArgb(TrackBar1.Value, TrackBar2.Value, TrackBar3.Value, TrackBar4.Value)
                 PictureBox5.BackColor = Color.FromArgb(TrackBar5.Value, TrackBar6.Value, TrackBar7.Value, TrackBar8.Value)
 
@@ -258,7 +254,7 @@ Partial Public Class Form1
         Dim selectfile As Boolean
 
         ID = TextBox3.Text
-        selectfile = MDB_SELECT(Database)    '   ★変数 bm,bl,bd,bs,am,al,ad,bw,simei に読込完了
+        selectfile = MDB_SELECT(Database)    '   ★変数 bm,bl,bd,bs,am,al,ad,bw,memo に読込完了
         If selectfile = True Then
             MsgBox("検索該当しました")
         Else
@@ -273,7 +269,7 @@ Partial Public Class Form1
         TextBox12.Text = al
         TextBox13.Text = ad
         TextBox14.Text = bw
-        TextBox4.Text = Simei
+        TextBox4.Text = Memo
 
 
     End Sub
@@ -294,7 +290,7 @@ Partial Public Class Form1
         ad = TextBox13.Text
         bw = TextBox14.Text
         ID = TextBox3.Text
-        Simei = TextBox4.Text
+        Memo = TextBox4.Text
 
         ' 1 means added, 2 means updated, and anything else means the save failed.
         insupdate = MDB_INSERTUPDATE(Database)
@@ -334,7 +330,7 @@ Partial Public Class Form1
         Dim i As Integer
         i = MDB_READ(Database)
         i = MDB_SHOW(Database)
-        TextBox4.Text = Simei
+        TextBox4.Text = Memo
         TextBox7.Text = bm
         TextBox8.Text = bl
         TextBox9.Text = bd
@@ -364,7 +360,7 @@ Partial Public Class Form1
 
         Database = TextBox1.Text & "\" & TextBox2.Text
         ID = TextBox3.Text
-        selectfile = MDB_SELECT(Database)    '   ★変数 bm,bl,bd,bs,am,al,ad,bw,simei に読込完了
+        selectfile = MDB_SELECT(Database)    '   ★変数 bm,bl,bd,bs,am,al,ad,bw,memo に読込完了
 
         TextBox7.Text = bm
         TextBox8.Text = bl
@@ -374,7 +370,7 @@ Partial Public Class Form1
         TextBox12.Text = al
         TextBox13.Text = ad
         TextBox14.Text = bw
-        TextBox4.Text = Simei
+        TextBox4.Text = Memo
     End Sub
 
     ''' <summary>
@@ -387,35 +383,29 @@ Partial Public Class Form1
         ' ReDim clears every slot on each read, so days without a record stay 0 and the > 0 checks
         ' in the chart skip them.
         ReDim bheikin(1000, 20)
-        Dim bb As Integer = 0
+        Dim result As Integer = 0
 
-        Dim adox As ADODB.Connection = New ADODB.ConnectionClass
-        Dim konxn As New OleDb.OleDbConnection
-        Dim rs As ADODB.Recordset = New ADODB.RecordsetClass
+        Dim cn As New OleDb.OleDbConnection
 
         ' Engine Type=5 selects the Jet 4.0 database format, the same as MDB_SHOW.
-        konxn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & PistrMakPath & ";Jet OLEDB:Engine Type=5;"
-        Dim koman As New OleDb.OleDbCommand
-        koman.Connection = konxn
-        koman.CommandText = "Select * from dataTable"
+        cn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & PistrMakPath & ";Jet OLEDB:Engine Type=5;"
+        Dim cmd As New OleDb.OleDbCommand
+        cmd.Connection = cn
+        cmd.CommandText = "Select * from dataTable"
         Try
-            konxn.Open()   ' DATABASEを開く
+            cn.Open()   ' DATABASEを開く
         Catch ex As Exception
-            Return bb
+            Return result
         End Try
 
-        Dim odr As OleDb.OleDbDataReader = koman.ExecuteReader()
+        Dim odr As OleDb.OleDbDataReader = cmd.ExecuteReader()
         Dim valChar(2000000, 15) As String
-        Dim start_ As Integer = Val(TextBox15.Text)
+        Dim dayCount As Integer = Val(TextBox15.Text)
         ' maisu is only used for the day value listed in ListBox2.
-        Dim maisu As Integer = start_ * (-1)
-        Dim ost(1000, 20) As String
-        Dim hen As Boolean
-        Dim agef As Integer = Val(TextBox17.Text)
-        Dim aget As Integer = Val(TextBox18.Text)
-        Dim ageb As Integer = Val(TextBox19.Text)
-        Dim aget2 As Integer = Val(TextBox20.Text)
-        Dim j3 As Integer = 0
+        Dim maisu As Integer = dayCount * (-1)
+        Dim dayFields(1000, 20) As String
+        Dim parsed As Boolean
+        Dim pickedDayTaken As Integer = 0
 
         w11 = 0
         w22 = 0
@@ -448,27 +438,27 @@ Partial Public Class Form1
         While (odr.Read())   'データを繰り返し読み込む()
             ' The yyyyMMdd key gets slashes inserted at positions 4 and 7 to become yyyy/MM/dd
             ' before parsing.
-            Dim ID As String = odr(0).ToString.Insert(4, "/")
-            ID = ID.Insert(7, "/")
-            Dim IDIDID As Date
-            ' If the parse fails, IDIDID stays Date.MinValue and iid is very large. The row still
-            ' adds to the totals, but the iid <= 1000 check keeps it out of the chart arrays.
-            hen = Date.TryParse(ID, IDIDID)
-            Dim day As Date = IDIDID.AddDays(If(hen, maisu, 0)).ToString
+            Dim dateText As String = odr(0).ToString.Insert(4, "/")
+            dateText = dateText.Insert(7, "/")
+            Dim recordDate As Date
+            ' If the parse fails, recordDate stays Date.MinValue and daysBack is very large. The row
+            ' still adds to the totals, but the daysBack <= 1000 check keeps it out of the chart
+            ' arrays.
+            parsed = Date.TryParse(dateText, recordDate)
+            Dim day As Date = recordDate.AddDays(If(parsed, maisu, 0)).ToString
             ' ts.Days drops the partial day, and the picker value carries a time of day. A record
-            ' two calendar days back from a picked time of 14:00 gives 2 days 14 hours, so iid is
-            ' 2.
-            Dim ts As TimeSpan = DateTimePicker1.Value - IDIDID
-            Dim dd As String = ts.Days.ToString
-            Dim iid As Integer = Integer.Parse(dd)
+            ' two calendar days back from a picked time of 14:00 gives 2 days 14 hours, so daysBack
+            ' is 2.
+            Dim ts As TimeSpan = DateTimePicker1.Value - recordDate
+            Dim daysBack As Integer = ts.Days
 
-            ' iid is the number of whole days from DateTimePicker1 back to the record. 0 is the
-            ' picked day, positive is earlier, and negative (later records) is left out. j3 lets
-            ' only the first record on the picked day through.
-            If iid > 0 Or (iid = 0 And j3 = 0) Then
+            ' daysBack is the number of whole days from DateTimePicker1 back to the record. 0 is the
+            ' picked day, positive is earlier, and negative (later records) is left out.
+            ' pickedDayTaken lets only the first record on the picked day through.
+            If daysBack > 0 Or (daysBack = 0 And pickedDayTaken = 0) Then
 
-                If iid = 0 Then
-                    j3 = 1
+                If daysBack = 0 Then
+                    pickedDayTaken = 1
                 End If
 
                 ' Integer.TryParse returns a Boolean. Stored in an Integer, True becomes -1 and
@@ -524,37 +514,37 @@ Partial Public Class Form1
                 ListBox5.Items.Add(bmt & "," & bmn & "," & bma)
                 ListBox6.Items.Add(blt & "," & bln & "," & bla)
 
-                ' bheikin and ost hold day offsets 0 to 1000 only. The chart reads bheikin(i, ...)
-                ' for i up to TextBox15, so that value must stay at or below 1000.
-                If iid <= 1000 Then
+                ' bheikin and dayFields hold day offsets 0 to 1000 only. The chart reads
+                ' bheikin(i, ...) for i up to TextBox15, so that value must stay at or below 1000.
+                If daysBack <= 1000 Then
                     For n As Integer = 0 To odr.FieldCount - 1
                         If n >= 0 Then
-                            ost(iid, n) = odr(n)
+                            dayFields(daysBack, n) = odr(n)
                         End If
                     Next n
                     For k As Integer = 0 To 7
                         ' Field 0 is the date key and fields 1 to 7 are readings; any that do not
                         ' parse stay 0.
-                        Integer.TryParse(ost(iid, k), bheikin(iid, k))
+                        Integer.TryParse(dayFields(daysBack, k), bheikin(daysBack, k))
                     Next k
 
                     ' Columns 1, 3, 5 and 7 are before-meal readings and 2, 4 and 6 are
                     ' after-meal, matching the totals above. An empty reading counts as 0 but
                     ' still divides by 4, so 100, 120, 0, 140 gives 90. CInt rounds halves to
                     ' even: 462 / 4 = 115.5 becomes 116.
-                    bheikin(iid, 8) = CInt((bheikin(iid, 1) + bheikin(iid, 3) + bheikin(iid, 5) + bheikin(iid, 7)) / 4)  '   食前の平均 確認
+                    bheikin(daysBack, 8) = CInt((bheikin(daysBack, 1) + bheikin(daysBack, 3) + bheikin(daysBack, 5) + bheikin(daysBack, 7)) / 4)  '   食前の平均 確認
                     ' The same rule applies over three values: 150, 0, 180 gives 110.
-                    bheikin(iid, 9) = CInt((bheikin(iid, 2) + bheikin(iid, 4) + bheikin(iid, 6)) / 3)  '   食後の平均 確認
-                    ListBox3.Items.Add("食前 ," & bheikin(iid, 8) & "-" & iid)
-                    ListBox3.Items.Add("食後 ," & bheikin(iid, 9) & "-" & iid)
+                    bheikin(daysBack, 9) = CInt((bheikin(daysBack, 2) + bheikin(daysBack, 4) + bheikin(daysBack, 6)) / 3)  '   食後の平均 確認
+                    ListBox3.Items.Add("食前 ," & bheikin(daysBack, 8) & "-" & daysBack)
+                    ListBox3.Items.Add("食後 ," & bheikin(daysBack, 9) & "-" & daysBack)
                 End If
             End If
 
             ListBox2.Items.Add(odr(0))
-            ListBox2.Items.Add(ID)
-            ListBox2.Items.Add(IDIDID)
+            ListBox2.Items.Add(dateText)
+            ListBox2.Items.Add(recordDate)
             ListBox2.Items.Add(day)
-            ListBox2.Items.Add(iid)  '   基本データ
+            ListBox2.Items.Add(daysBack)  '   基本データ
             For i As Integer = 0 To odr.FieldCount - 1
                 ' strId is the key minus its first two characters. It is used as an integer index
                 ' into valChar, so it must be numeric and no more than 2000000.
@@ -566,14 +556,14 @@ Partial Public Class Form1
             Next i
         End While
         odr.Close()
-        konxn.Close()
-        bb = 2
+        cn.Close()
+        result = 2
 
         ListBox4.Items.Add("1食前 ," & bma)   ''' Listboxはただの確認用
         ListBox4.Items.Add("1食前 ," & bmt)   ''' Listboxはただの確認用
         ListBox4.Items.Add("3食前 ," & bmn)   ''' Listboxはただの確認用
 
-        Return bb
+        Return result
     End Function
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click   '   本文終了まで読み込みButton

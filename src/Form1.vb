@@ -56,7 +56,7 @@ Partial Public Class Form1
     Dim al As String
     Dim ad As String
     Dim bw As String
-    Dim Simei As String
+    Dim Memo As String
 
     ' 機能：新しいデータベースを作成する
     ' 引数：入)作成するデータベースの格納パス
@@ -201,18 +201,18 @@ Partial Public Class Form1
             ' A keyset cursor with optimistic locking gives an updatable recordset, so rows are
             ' added or changed in place without separate INSERT or UPDATE statements.
             rst.Open(strSQL, cnn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            Dim NSS As Integer
-            NSS = 0
-            ' NSS is 1 only when at least one of the nine values is non-empty.
-            If bm = "" And bl = "" And bd = "" And bs = "" And am = "" And al = "" And ad = "" And bw = "" And Simei = "" Then
-                NSS = 0
+            Dim hasValues As Integer
+            hasValues = 0
+            ' hasValues is 1 only when at least one of the nine values is non-empty.
+            If bm = "" And bl = "" And bd = "" And bs = "" And am = "" And al = "" And ad = "" And bw = "" And Memo = "" Then
+                hasValues = 0
             Else
-                NSS = 1
+                hasValues = 1
 
             End If
 
             '該当者なし
-            If rst.EOF And NSS = 1 Then
+            If rst.EOF And hasValues = 1 Then
                 '新規データ追加
                 rst.AddNew()
                 'フィールド値の指定
@@ -227,7 +227,7 @@ Partial Public Class Form1
                 rst.Fields("昼食後").Value = al
                 rst.Fields("夕食後").Value = ad
                 rst.Fields("体重").Value = bw
-                rst.Fields("メモ").Value = Simei
+                rst.Fields("メモ").Value = Memo
 
                 MDB_INSERTUPDATE = 1
             Else
@@ -243,7 +243,7 @@ Partial Public Class Form1
                 rst.Fields("昼食後").Value = al
                 rst.Fields("夕食後").Value = ad
                 rst.Fields("体重").Value = bw
-                rst.Fields("メモ").Value = Simei
+                rst.Fields("メモ").Value = Memo
                 MDB_INSERTUPDATE = 2
             End If
             rst.Update()
@@ -298,7 +298,7 @@ Partial Public Class Form1
                 al = ""
                 ad = ""
                 bw = ""
-                Simei = ""
+                Memo = ""
 
             Else
                 ' CStr throws on a Null field; the exception is caught, the fields read so far
@@ -312,7 +312,7 @@ Partial Public Class Form1
                 al = CStr(rst.Fields("昼食後").Value)
                 ad = CStr(rst.Fields("夕食後").Value)
                 bw = CStr(rst.Fields("体重").Value)
-                Simei = CStr(rst.Fields("メモ").Value)
+                Memo = CStr(rst.Fields("メモ").Value)
                 '正常終了
                 MDB_SELECT = True
             End If
@@ -371,7 +371,7 @@ Partial Public Class Form1
                 al = ""
                 ad = ""
                 bw = ""
-                Simei = ""
+                Memo = ""
                 'レコード削除
                 rst.Delete(ADODB.AffectEnum.adAffectCurrent)
                 MDB_DELETE = 1

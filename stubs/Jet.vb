@@ -151,10 +151,6 @@ Namespace Global.ADODB
         End Sub
     End Class
 
-    Public Class ConnectionClass
-        Inherits Connection
-    End Class
-
     ' Rows of a query, edited in memory and written back by Update.
     Public Class Recordset
         Private adapter As SqliteDataAdapter
@@ -208,10 +204,6 @@ Namespace Global.ADODB
             adapter.Dispose()
             adapter = Nothing
         End Sub
-    End Class
-
-    Public Class RecordsetClass
-        Inherits Recordset
     End Class
 
     Public Class Field
