@@ -400,9 +400,9 @@ Partial Public Class Form1
 
         Dim odr As OleDb.OleDbDataReader = cmd.ExecuteReader()
         Dim valChar(2000000, 15) As String
-        Dim dayCount As Integer = Val(TextBox15.Text)
+        Dim start_ As Integer = Val(TextBox15.Text)
         ' maisu is only used for the day value listed in ListBox2.
-        Dim maisu As Integer = dayCount * (-1)
+        Dim maisu As Integer = start_ * (-1)
         Dim dayFields(1000, 20) As String
         Dim parsed As Boolean
         Dim pickedDayTaken As Integer = 0
@@ -649,9 +649,9 @@ Partial Public Class Form1
         Dim pnblue As Pen
         ' TextBox26 (line width) and TextBox21 (point radius) come from setting.doc fields 9 and
         ' 8.
-        Dim kakujikan As Integer = CInt(TextBox26.Text)  '    太さ指定文字列を数値に変換
-        pnred = New Pen(Color.Red, kakujikan)    '   数値を引数に
-        pnblue = New Pen(Color.Blue, kakujikan)    '   数値を引数に
+        Dim lineWidth As Integer = CInt(TextBox26.Text)  '    太さ指定文字列を数値に変換
+        pnred = New Pen(Color.Red, lineWidth)    '   数値を引数に
+        pnblue = New Pen(Color.Blue, lineWidth)    '   数値を引数に
 
         Dim gr As Graphics = e.Graphics
         Dim fnt As Font = New Font("MS 明朝", 8)
@@ -670,10 +670,9 @@ Partial Public Class Form1
         Dim aget As Integer = CInt(TextBox18.Text)
         Dim ageb As Integer = CInt(TextBox19.Text)
         Dim aget2 As Integer = CInt(TextBox20.Text)
-        Dim aget3 As Integer = agef * 1
         Dim start_ As Integer = CInt(TextBox15.Text)        ' データグラフsetting
         Dim saisho As Date = DateTimePicker1.Value        ' 各指定
-        Dim kakuten As Integer = CInt(TextBox21.Text)        '
+        Dim pointRadius As Integer = CInt(TextBox21.Text)        '
 
         Dim i As Integer
         ' i is the day offset, the same index MDB_READ uses for bheikin. A start_ above 1000 reads
@@ -682,7 +681,6 @@ Partial Public Class Form1
             ' Remove(0, 8) keeps the day part of a yyyy/MM/dd short date, so this needs that date
             ' format. A leading zero is dropped below, so "05" becomes "5".
             Dim day As String = saisho.ToShortDateString.Remove(0, 8)
-            Dim dayyy As Integer = Integer.Parse(day)
             If Integer.Parse(day) < 10 Then
                 day = day.Replace("0", "")
             End If
@@ -697,7 +695,7 @@ Partial Public Class Form1
                 ' Values are scaled over 0 to 600 and are not clamped. Example: aget 50, aget2 450
                 ' and a value of 150 give 400 * 450 / 600 + 50 = 350.
                 Dim newy As Integer = CInt((aget2 - aget) * (600 - bheikin(i, 8)) / 600 + aget)
-                e.Graphics.FillEllipse(Brushes.Blue, newx - kakuten, newy - kakuten, kakuten * 2, kakuten * 2)  '   ★１０点と線
+                e.Graphics.FillEllipse(Brushes.Blue, newx - pointRadius, newy - pointRadius, pointRadius * 2, pointRadius * 2)  '   ★１０点と線
                 ' The previous point starts at 0,0, so the product is 0 until a point has been
                 ' drawn. The first point therefore gets no line, and days with no value are
                 ' bridged. The after-meal series below works the same way.
@@ -713,7 +711,7 @@ Partial Public Class Form1
             If bheikin(a, 9) > 0 Then
                 Dim newx2 As Integer = CInt(((ageb - agef) * (start_ - a)) / start_ + agef)
                 Dim newy2 As Integer = CInt((aget2 - aget) * (600 - bheikin(a, 9)) / 600 + aget)
-                e.Graphics.FillEllipse(Brushes.Red, newx2 - kakuten, newy2 - kakuten, kakuten * 2, kakuten * 2)  '   ★１０点と線
+                e.Graphics.FillEllipse(Brushes.Red, newx2 - pointRadius, newy2 - pointRadius, pointRadius * 2, pointRadius * 2)  '   ★１０点と線
                 If ((oldx2 * oldy2) > 0) Then
                     gr.DrawLine(pnred, newx2, newy2, oldx2, oldy2)
                 End If
@@ -724,11 +722,8 @@ Partial Public Class Form1
 
         Dim fontsize As Integer
         fontsize = 20
-        Dim cccc As Integer
-        Dim sssss As String
+        Dim valueText As String
 
-        Dim ixyz As Pen
-        ixyz = New Pen(Color.Black)
         Dim pnred2 As Pen
         pnred2 = New Pen(Color.Red, 2)
         Dim pnorange As Pen
@@ -737,17 +732,16 @@ Partial Public Class Form1
         pnskyblue = New Pen(Color.SkyBlue, 2)
         Dim pnblue2 As Pen
         pnblue2 = New Pen(Color.Blue)
-        cccc = -10
 
         gr.DrawLine(pnblack, agef, aget, agef, aget2)
         gr.DrawLine(pnblack, agef, aget2, ageb, aget2)   ''' ｘ軸
 
         For c = 0 To 600 Step 50
-            sssss = c.ToString
+            valueText = c.ToString
             Dim cc As Integer = CInt((aget2 - aget) * (600 - c) / 600 + aget)
             pngray.DashStyle = Drawing2D.DashStyle.Dot
             gr.DrawLine(pngray, agef, cc, ageb, cc)
-            gr.DrawString(sssss, fnt, Brushes.Black, agef - 5 - e.Graphics.MeasureString(sssss, fnt).Width, (aget2 - aget) * (600 - c) / 600 + aget - 6)
+            gr.DrawString(valueText, fnt, Brushes.Black, agef - 5 - e.Graphics.MeasureString(valueText, fnt).Width, (aget2 - aget) * (600 - c) / 600 + aget - 6)
         Next
     End Sub
 

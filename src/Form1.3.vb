@@ -23,7 +23,7 @@ Partial Public Class Form1
         Dim penCircle_red As New Pen(Color.Red, Radius_circle)
         Dim penLine As New Pen(Color.Black, 1)
         Dim StringVal$
-        Dim Coord_X_circle As Integer
+        Dim Coord_Y_Grid As Integer
 
         ' The layout comes from text boxes by implicit conversion.
         Dim startpoint As Integer = TextBox17.Text
@@ -146,9 +146,8 @@ Partial Public Class Form1
             ' Setting DashStyle changes pngray itself, so every later use of that pen draws
             ' dotted.
             pngray.DashStyle = Drawing2D.DashStyle.Dot
-            ' Despite its name, Coord_X_circle holds the y of the grid line here.
-            Coord_X_circle = (Coord_Y_Day_End - Coord_Y_Start) * (600 - i) / 600 + Coord_Y_Start
-            g.DrawLine(pngray, startpoint, Coord_X_circle, Coord_X_Day_End, Coord_X_circle)
+            Coord_Y_Grid = (Coord_Y_Day_End - Coord_Y_Start) * (600 - i) / 600 + Coord_Y_Start
+            g.DrawLine(pngray, startpoint, Coord_Y_Grid, Coord_X_Day_End, Coord_Y_Grid)
             g.DrawString(StringVal$, fnt6, Brushes.Black, startpoint - 5 - e.Graphics.MeasureString(StringVal$, fnt6).Width, (Coord_Y_Day_End - Coord_Y_Start) * (600 - i) / 600 + Coord_Y_Start - 6)
         Next
         fnt6.Dispose()
@@ -250,7 +249,6 @@ Partial Public Class Form1
         Dim Coord_Y_Day_Axis_End As Integer = TextBox30.Text
         Dim Coord_X_Day_Axis_Zero As Integer = TextBox29.Text
         Dim Coord_Y_Axis_Zero As Integer = TextBox27.Text '0点割り合わせ（座標Y軸左上点）高
-        Dim Coord_X_Day_Axis_during As Integer = Coord_X_Day_Axis_End * 1
 
         Dim changday As Integer
         Dim Day_Split_Number As Integer = TextBox15.Text  '日のグラフ分割数　

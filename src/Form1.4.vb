@@ -28,20 +28,17 @@ Partial Public Class Form1
         Dim g As Graphics
         Dim bunkatusuu As TimeSpan
         Dim yy As String
-        Dim y As Integer
         Dim fnt2 As Font
         Dim koumoku(9) As String
         Dim retsuIchi(10) As Integer
-        Dim onaji As String
         ' Y of the first data row. The column headings sit 20 above it and the title 70 above it.
-        Dim yokoHatigatu As Integer = 150
-        Dim onaji2 As String
+        Dim rowY As Integer = 150
+        Dim cellText As String
 
 
         g = e.Graphics
-        onaji = "Black"
 
-        g.DrawString("食前血糖/食後血糖推移グラフ (" & saishoday.ToShortDateString & "～" & DateTimePicker1.Value.ToShortDateString & ")", fnt4, Brushes.Black, 200, yokoHatigatu - 70)
+        g.DrawString("食前血糖/食後血糖推移グラフ (" & saishoday.ToShortDateString & "～" & DateTimePicker1.Value.ToShortDateString & ")", fnt4, Brushes.Black, 200, rowY - 70)
 
         fnt2 = New Font("ＭＳ Ｐゴシック", 9)
 
@@ -64,11 +61,9 @@ Partial Public Class Form1
         ' Heading positions follow the grid's column widths, so the printout keeps the on-screen
         ' widths. The grid needs at least ten columns.
         For x = 0 To 9
-            g.DrawString(koumoku(x), fnt2, Brushes.Black, moji, yokoHatigatu - 20)
+            g.DrawString(koumoku(x), fnt2, Brushes.Black, moji, rowY - 20)
             moji = moji + DataGridView1.Columns(x).Width
         Next
-
-        Dim si As String
 
         Dim hidarimoji As Integer = 0
         Dim z As Integer
@@ -95,10 +90,7 @@ Partial Public Class Form1
                 ' on the picker's own date gives at least 1.
                 bunkatusuu = DateTimePicker1.Value.AddDays(1) - OldTime
 
-                y = bunkatusuu.Days
-
-                si = y.ToString
-                EndOfPoint = Int32.Parse(si)
+                EndOfPoint = bunkatusuu.Days
             Catch ex As Exception
                 EndOfPoint = 0
             End Try
@@ -110,21 +102,21 @@ Partial Public Class Form1
                 For j = 0 To 8
 
                     If DataGridView1.Rows(z).Cells(j).Value Is Nothing Then
-                        onaji2 = ""
+                        cellText = ""
                     Else
-                        onaji2 = DataGridView1.Rows(z).Cells(j).Value.ToString
+                        cellText = DataGridView1.Rows(z).Cells(j).Value.ToString
                     End If
 
-                    If j = 0 And onaji2 <> "" Then
-                        onaji2 = onaji2.ToString.Insert(4, "/")
-                        onaji2 = onaji2.Insert(7, "/")
+                    If j = 0 And cellText <> "" Then
+                        cellText = cellText.Insert(4, "/")
+                        cellText = cellText.Insert(7, "/")
                     End If
                     ' Right-aligns each value: the column's left edge plus its width, minus the
                     ' measured text width.
-                    g.DrawString(onaji2, fnt2, Brushes.Black, moji - e.Graphics.MeasureString(onaji2, fnt2).Width + DataGridView1.Columns(j).Width, yokoHatigatu)
+                    g.DrawString(cellText, fnt2, Brushes.Black, moji - e.Graphics.MeasureString(cellText, fnt2).Width + DataGridView1.Columns(j).Width, rowY)
                     ' Left border of the cell. It spans one row height, ending 5 units above the
                     ' text baseline, the same band the shading fills.
-                    g.DrawLine(pn, moji, yokoHatigatu - 5, moji, yokoHatigatu - DataGridView1.Rows(z).Height - 5)
+                    g.DrawLine(pn, moji, rowY - 5, moji, rowY - DataGridView1.Rows(z).Height - 5)
 
 
                     Dim cola As Integer = TrackBar1.Value
@@ -145,10 +137,10 @@ Partial Public Class Form1
                     ' 2, 4 and 6 (after meals) the second. The date and weight columns stay
                     ' unshaded. The alpha bar makes the shading translucent.
                     If j = 1 Or j = 3 Or j = 5 Or j = 7 Then
-                        e.Graphics.FillRectangle(SB, moji, yokoHatigatu - DataGridView1.Rows(z).Height - 5, DataGridView1.Columns(j).Width, DataGridView1.Rows(z).Height)
+                        e.Graphics.FillRectangle(SB, moji, rowY - DataGridView1.Rows(z).Height - 5, DataGridView1.Columns(j).Width, DataGridView1.Rows(z).Height)
                     End If
                     If j = 2 Or j = 4 Or j = 6 Then
-                        e.Graphics.FillRectangle(Sbb, moji, yokoHatigatu - DataGridView1.Rows(z).Height - 5, DataGridView1.Columns(j).Width, DataGridView1.Rows(z).Height)
+                        e.Graphics.FillRectangle(Sbb, moji, rowY - DataGridView1.Rows(z).Height - 5, DataGridView1.Columns(j).Width, DataGridView1.Rows(z).Height)
                     End If
                     SB.Dispose()
                     Sbb.Dispose()
@@ -172,29 +164,29 @@ Partial Public Class Form1
                     memo2 = DataGridView1.Rows(z).Cells(9).Value.ToString
                 End If
 
-                g.DrawString(memo2, fnt2, Brushes.Black, moji, yokoHatigatu)
-                g.DrawLine(pn, moji, yokoHatigatu - 5, moji, yokoHatigatu - DataGridView1.Rows(z).Height - 5)
+                g.DrawString(memo2, fnt2, Brushes.Black, moji, rowY)
+                g.DrawLine(pn, moji, rowY - 5, moji, rowY - DataGridView1.Rows(z).Height - 5)
                 moji = moji + DataGridView1.Columns(9).Width
 
-                g.DrawLine(pn, moji, yokoHatigatu - 5, hidarimoji, yokoHatigatu - 5)
+                g.DrawLine(pn, moji, rowY - 5, hidarimoji, rowY - 5)
 
                 ' Only printed rows move the line down, so skipped rows leave no gaps.
-                yokoHatigatu = yokoHatigatu + DataGridView1.Rows(z).Height
+                rowY = rowY + DataGridView1.Rows(z).Height
 
             End If
 
         Next
 
         Try
-            Dim yokoPera As Integer
+            Dim topY As Integer
             ' Top border of the grid, one row height and 5 units above the first data row at 150.
             ' With fewer than two rows, Rows(1) throws, and the top and right borders are skipped.
-            yokoPera = 150 - DataGridView1.Rows(1).Height - 5
+            topY = 150 - DataGridView1.Rows(1).Height - 5
 
-            g.DrawLine(pn, moji, yokoPera, hidarimoji, yokoPera)
+            g.DrawLine(pn, moji, topY, hidarimoji, topY)
             ' Right border down to the last printed row's bottom line. It meets that line only
             ' when all rows share one height.
-            g.DrawLine(pn, moji, yokoPera, moji, yokoHatigatu - DataGridView1.Rows(1).Height - 5)
+            g.DrawLine(pn, moji, topY, moji, rowY - DataGridView1.Rows(1).Height - 5)
         Catch ex As Exception
         End Try
 
@@ -215,7 +207,7 @@ Partial Public Class Form1
     ''' Handles PictureBox3's MouseEnter, so just moving the pointer over it opens the website.
     ''' Clicking it (below) does the same.
     ''' </summary>
-    Private Sub LinkLabel1_MouseEnter(sender As Object, e As System.EventArgs) Handles PictureBox3.MouseEnter
+    Private Sub PictureBox3_MouseEnter(sender As Object, e As System.EventArgs) Handles PictureBox3.MouseEnter
 
         Dim ps As New Process()
         ' Starting a URL as a file name relies on UseShellExecute, which defaults to True on .NET
@@ -361,10 +353,10 @@ Partial Public Class Form1
     Private Sub Button13_Click(sender As System.Object, e As System.EventArgs) Handles Button13.Click
         ' Saved as ten comma-separated fields: A,R,G,B of the first colour, A,R,G,B of the second,
         ' then the two text boxes. A comma typed into either box becomes an extra field.
-        Dim singodaihyou As String = Label35.Text & "," & Label36.Text & "," & Label37.Text & "," & Label38.Text & "," & Label39.Text & "," & Label40.Text & "," & Label41.Text & "," & Label42.Text & "," & TextBox21.Text & "," & TextBox26.Text
+        Dim settingLine As String = Label35.Text & "," & Label36.Text & "," & Label37.Text & "," & Label38.Text & "," & Label39.Text & "," & Label40.Text & "," & Label41.Text & "," & Label42.Text & "," & TextBox21.Text & "," & TextBox26.Text
         ' The relative name resolves against the current working directory. False overwrites the
         ' file, and Encoding.Default is the system's ANSI code page.
-        My.Computer.FileSystem.WriteAllText("setting.doc", singodaihyou, False, System.Text.Encoding.Default)
+        My.Computer.FileSystem.WriteAllText("setting.doc", settingLine, False, System.Text.Encoding.Default)
         MessageBox.Show("更新しました")
     End Sub
 
