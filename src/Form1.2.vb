@@ -127,8 +127,8 @@ Partial Public Class Form1
         TextBox2.Text = "data.mdb"
         Dim databaseExists As Boolean
         Dim selectfile As Integer
-        databaseExists = My.Computer.FileSystem.FileExists(fi.DirectoryName + "\" + "data.mdb")
         Database = fi.DirectoryName + "\" + "data.mdb"
+        databaseExists = My.Computer.FileSystem.FileExists(Database)
 
         If Not databaseExists Then
             Dim created As Boolean      ' ACCESS 作ります
